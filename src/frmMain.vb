@@ -11,6 +11,7 @@ Public Class frmMain
             ' early.
             gApp.bSaveXML = False
             Application.Exit()
+            Exit Sub
         End If
 
         Dim bProceedWithOpening As Boolean = True
@@ -572,6 +573,8 @@ Public Class frmMain
         End If
     End Sub
     Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Under Mono, Application.Exit in Load has already disposed the form when Shown is raised.
+        If Me.IsDisposed Then Exit Sub
         ' The auto-attach pass runs every time the form is first shown, not only when started with
         ' STARTUP.
         RefreshGrid(True)
