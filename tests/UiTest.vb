@@ -32,11 +32,34 @@ Public MustInherit Class UiTest
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             frm.Close()
         Next
-        For Each prc As Process In Process.GetProcessesByName("Outlook")
-            prc.Kill()
-            prc.WaitForExit()
-        Next
+        Do While Rethinkit.clsUtils.ProcessIsRunning("Outlook")
+            For Each prc As Process In Process.GetProcesses()
+                Try
+                    If Path.GetFileName(prc.ProcessName) = "Outlook" Then prc.Kill()
+                Catch ex As InvalidOperationException
+                End Try
+            Next
+            Threading.Thread.Sleep(100)
+        Loop
+        Application.DoEvents()
     End Sub
+
+    ''' <summary>
+    ''' Starts the program as its users do, in a process of its own, with these settings saved
+    ''' where Mono keeps them for it (setting name and value, in pairs).
+    ''' </summary>
+    Protected Shared Function StartProgram(ByVal strArgs As String, ParamArray strSettings() As String) As Process
+        Dim strExe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory.Replace("/tests/bin/", "/src/bin/"), "SmartPST.exe")
+        Dim strHash As String = String.Concat(Security.Cryptography.SHA1.Create().ComputeHash(Text.Encoding.UTF8.GetBytes(New Uri(strExe).AbsoluteUri)).Select(Function(b) b.ToString("x2")))
+        Dim strConfig As String = Path.Combine(Work, "data/SmartPST/SmartPST.exe_Url_" & strHash & "/user.config")
+        Directory.CreateDirectory(Path.GetDirectoryName(strConfig))
+        Dim strValues As String = ""
+        For i As Integer = 0 To strSettings.Length - 1 Step 2
+            strValues &= "<setting name=""" & strSettings(i) & """ serializeAs=""String""><value>" & strSettings(i + 1) & "</value></setting>"
+        Next
+        File.WriteAllText(strConfig, "<configuration><configSections><sectionGroup name=""userSettings"" type=""System.Configuration.UserSettingsGroup, System""><section name=""SmartPST.My.MySettings"" type=""System.Configuration.ClientSettingsSection, System"" /></sectionGroup></configSections><userSettings><SmartPST.My.MySettings>" & strValues & "</SmartPST.My.MySettings></userSettings></configuration>")
+        Return Process.Start(New ProcessStartInfo("mono", """" & strExe & """ " & strArgs) With {.UseShellExecute = False})
+    End Function
 
     ''' <summary>A PST file: the signature, then the display name it holds.</summary>
     Protected Shared Function Pst(ByVal strName As String, Optional ByVal strDisplayName As String = "") As String

@@ -10,13 +10,29 @@ Namespace Global.Rethinkit
             End Using
         End Function
 
+        ''' <summary>
+        ''' The running processes of that name. Mono names a process that this one started by its
+        ''' full path, so the name is compared without its folder.
+        ''' </summary>
+        Private Shared Function ProcessesNamed(ByVal strName As String) As Process()
+            Dim lstNamed As New List(Of Process)
+            For Each prc As Process In Process.GetProcesses()
+                Try
+                    If String.Compare(IO.Path.GetFileName(prc.ProcessName), strName, True) = 0 Then lstNamed.Add(prc)
+                Catch ex As InvalidOperationException
+                    ' The process has ended meanwhile.
+                End Try
+            Next
+            Return lstNamed.ToArray()
+        End Function
+
         Public Shared Function ProcessIsRunning(ByVal strName As String) As Boolean
-            Return Process.GetProcessesByName(strName).Length > 0
+            Return ProcessesNamed(strName).Length > 0
         End Function
 
         ''' <summary>Brings a running process of that name forward, or starts strExePath.</summary>
         Public Shared Sub ProcessActivate(ByVal strName As String, ByVal strExePath As String)
-            Dim prcRunning() As Process = Process.GetProcessesByName(strName)
+            Dim prcRunning() As Process = ProcessesNamed(strName)
             If prcRunning.Length > 0 Then
                 AppActivate(prcRunning(0).Id)
             Else
