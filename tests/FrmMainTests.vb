@@ -69,7 +69,7 @@ Public Class FrmMainTests
     Public Sub DroppedFilesAreAttached()
         Dim strA As String = Pst("a", "Alpha")
         Dim frm As frmMain = OpenMain()
-        Run(frm, "dgvPSTFiles_DragDrop", frm.dgvPSTFiles, New DragEventArgs(New DataObject(DataFormats.FileDrop, {strA}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Drop(frm, strA)
         Assert.Equal({"Alpha"}, Names(frm))
         Assert.Equal("Alpha", clsMain.PSTGetName(strA))
     End Sub
@@ -112,7 +112,7 @@ Public Class FrmMainTests
     Public Sub RemoveDetachesAndForgetsTheSelectedRows()
         Dim strA As String = Pst("a", "Alpha"), strB As String = Pst("b", "Beta"), strC As String = Pst("c", "Gamma")
         Dim frm As frmMain = OpenMain()
-        Run(frm, "dgvPSTFiles_DragDrop", frm.dgvPSTFiles, New DragEventArgs(New DataObject(DataFormats.FileDrop, {strA, strB, strC}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Drop(frm, strA, strB, strC)
         clsMain.PSTDetach(strB, True)
         SelectRows(frm, strA, strB)
         Dim lstAsked As List(Of String) = Answer("Yes")
@@ -173,7 +173,7 @@ Public Class FrmMainTests
         Dim frm As frmMain = OpenMain()
         frm.cboProfiles.SelectedItem = "Work"
         Assert.Empty(Names(frm))
-        Run(frm, "dgvPSTFiles_DragDrop", frm.dgvPSTFiles, New DragEventArgs(New DataObject(DataFormats.FileDrop, {strW}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Drop(frm, strW)
         frm.cboProfiles.SelectedItem = "Outlook"
         Assert.Equal({"Alpha"}, Names(frm))
         Dim strDefault As String = Nothing

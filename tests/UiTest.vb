@@ -80,6 +80,11 @@ Public MustInherit Class UiTest
         Return obj.GetType().GetMethod(strMember, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(obj, args)
     End Function
 
+    ''' <summary>Drops the files on the grid, as the file manager does.</summary>
+    Protected Shared Sub Drop(ByVal frm As frmMain, ParamArray strPaths() As String)
+        Run(frm, "dgvPSTFiles_DragDrop", frm.dgvPSTFiles, New DragEventArgs(New DataObject(DataFormats.FileDrop, strPaths), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+    End Sub
+
     Protected Shared Function Names(ByVal frm As frmMain) As String()
         Return frm.dgvPSTFiles.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray()
     End Function
