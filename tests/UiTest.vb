@@ -32,15 +32,15 @@ Public MustInherit Class UiTest
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             frm.Close()
         Next
-        Do While Rethinkit.clsUtils.ProcessIsRunning("Outlook")
-            For Each prc As Process In Process.GetProcesses()
-                Try
-                    If Path.GetFileName(prc.ProcessName) = "Outlook" Then prc.Kill()
-                Catch ex As InvalidOperationException
-                End Try
-            Next
-            Threading.Thread.Sleep(100)
-        Loop
+        WaitFor(Function()
+                    For Each prc As Process In Process.GetProcesses()
+                        Try
+                            If Path.GetFileName(prc.ProcessName) = "Outlook" Then prc.Kill()
+                        Catch ex As InvalidOperationException
+                        End Try
+                    Next
+                    Return Not Rethinkit.clsUtils.ProcessIsRunning("Outlook")
+                End Function)
         Application.DoEvents()
     End Sub
 
