@@ -17,5 +17,12 @@ Public Class frmOptions
 
     Private Sub btnUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdates.Click
         frmUpdate.ShowDialog()
+        ' Update Now ends the program with Application.Exit, which under Mono ends only frmUpdate's
+        ' own message loop: the loops of this dialog and of the main window would wait for good,
+        ' their windows closed. So the program ends here, saving its settings as on a normal close.
+        If IsDisposed Then
+            My.Settings.Save()
+            End
+        End If
     End Sub
 End Class

@@ -67,16 +67,33 @@ Public Class FrmUpdateTests
         Assert.False(frm.btnUpdate.Enabled)
     End Sub
 
+    ''' <summary>
+    ''' The program in a process of its own, for the test below: started as the program starts, then
+    ''' Options, "Check for updates", "Update Now" and "Yes" clicked, each click dispatched as a user's is.
+    ''' </summary>
+    Public Shared Sub Main()
+        strServed = strSample
+        Dim frm As frmMain = SmartPST.My.MyProject.Forms.frmMain, frmOpt As frmOptions = SmartPST.My.MyProject.Forms.frmOptions, frmUpd As frmUpdate = SmartPST.My.MyProject.Forms.frmUpdate
+        frmUpd.strManifestURL = strServer & "files/SmartPST.html"
+        AddHandler frm.Shown, Sub() frm.BeginInvoke(New Action(AddressOf frm.btnOptions.PerformClick))
+        AddHandler frmOpt.Shown, Sub() frmOpt.BeginInvoke(New Action(AddressOf frmOpt.btnUpdates.PerformClick))
+        AddHandler frmUpd.Shown, Sub() frmUpd.BeginInvoke(New Action(AddressOf frmUpd.btnUpdate.PerformClick))
+        Answer("Yes")
+        SmartPST.My.MyProject.Application.Run({})
+    End Sub
+
     <Fact>
-    Public Sub UpdateNowDownloadsShowsAndStartsThePackage()
-        Dim frm As frmUpdate = Check(strSample)
-        Dim lstAsked As List(Of String) = Answer("Yes")
-        frm.btnUpdate.PerformClick()
-        Assert.Contains("Exit program and upgrade?", Assert.Single(lstAsked))
+    Public Sub UpdateNowFromOptionsDownloadsShowsAndStartsThePackageThenEnds()
         Dim strPackage As String = Path.Combine(Path.GetTempPath(), "SmartPST64.msi")
+        File.Delete(strPackage)
+        Using prc As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SmartPST.Tests.exe") & """") With {.UseShellExecute = False})
+            Dim bEnded As Boolean = prc.WaitForExit(60000)
+            If Not bEnded Then prc.Kill()
+            Assert.True(bEnded)
+        End Using
         Assert.Equal(File.ReadAllText(Path.Combine(Root, "stubs/update/files/SmartPST64.msi")), File.ReadAllText(strPackage))
         Assert.True(LogHas("explorer.exe /select," & strPackage))
         Assert.True(LogHas("xdg-open " & strPackage))
-        Assert.True(frm.IsDisposed)
+        Assert.Contains("FormSize", File.ReadAllText(Directory.GetFiles(Path.Combine(Work, "data"), "user.config", SearchOption.AllDirectories).Single()))
     End Sub
 End Class
