@@ -113,8 +113,7 @@ Public Class clsMain
                     ' archive service names.
                     objService = objServices.Add("MSUPST MS")
                     strDisplayName = objService.DisplayName
-                    ' The name is captured before Configure so that a failed attach can be rolled
-                    ' back by display name.
+                    ' The name that Add gave the new service, read before Configure.
                     strDisplayName = objService.ProfSect(&H3001001E)
                     objPropBag = SmartPST.ProfManLoader.ProfManLoader.new_PropertyBag
                     objPropBag.Add(&H6700001E, strPSTPath)
@@ -127,9 +126,9 @@ Public Class clsMain
                     If strResult = "" Then
                         Exit For
                     Else
-                        ' Rolls back the half-added service. The exception text is still returned,
-                        ' whatever the detach returns.
-                        PSTDetach(strDisplayName, , strProfile)
+                        ' Rolls back the half-added service, which Add placed last: another archive
+                        ' may have the same default name. The exception text is still returned.
+                        objServices.Delete(objServices.Count)
                         Exit For
                     End If
                 Else
@@ -245,11 +244,10 @@ Public Class clsMain
                             Dim pbObjProps As ProfMan.PropertyBag = SmartPST.ProfManLoader.ProfManLoader.new_PropertyBag
                             pbObjProps.Add(&H3001001E, strPSTNewname)
                             Try
-                                ' A failed Configure is swallowed, so a matched archive reports
-                                ' success even if the rename did not apply.
+                                ' A failed Configure returns the exception text, as in PSTAttach.
                                 objService.Configure(, , pbObjProps)
                             Catch ex As System.Exception
-
+                                Return ex.ToString()
                             End Try
 
                             Exit For

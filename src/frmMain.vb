@@ -209,7 +209,9 @@ Public Class frmMain
         Dim img As Image
         If gApp.strOutlookExePath <> "" Then
             If IO.File.Exists(gApp.strOutlookExePath) Then
-                img = System.Drawing.Icon.ExtractAssociatedIcon(gApp.strOutlookExePath).ToBitmap()
+                Using icn As Icon = System.Drawing.Icon.ExtractAssociatedIcon(gApp.strOutlookExePath)
+                    img = icn.ToBitmap()
+                End Using
             Else
                 img = My.Resources.OutlookOld
             End If
@@ -217,13 +219,16 @@ Public Class frmMain
             img = My.Resources.OutlookOld
         End If
         ' A greyed icon means Outlook is not running. The Outlook button forces the coloured icon
-        ' because the launched process may not be visible yet.
+        ' because the launched process may not be visible yet. The images it replaces are freed.
+        Dim imgOld As Image = btnOutlook.Image
         If bRunning Or bForceActiveImage Then
             btnOutlook.Image = img
         Else
             Dim gimg As Image = BitmapToGray(img)
             btnOutlook.Image = gimg
+            img.Dispose()
         End If
+        If imgOld IsNot Nothing Then imgOld.Dispose()
         Dim strTooltip As String = "Outlook "
         If clsRegistry.OutlookIs64Bit Then
             strTooltip &= "(64 bit) "
@@ -288,7 +293,10 @@ Public Class frmMain
         Next
 
         Dim strSize As String = ""
-        For Each dr In dsApp1.dtPSTFiles.Rows
+        ' The loop runs over a copy of the rows, as DoEvents below may add, remove or reload rows
+        ' (Add, Remove, a change of profile); a row no longer in the table is skipped.
+        For Each dr In dsApp1.dtPSTFiles.Select()
+            If dr.RowState = DataRowState.Detached Then Continue For
             strPSTPath = dr.PSTPath
             Dim strStatus As String = ""
             lblTimer.Text = "Searching for '" & strPSTPath & "'..."
@@ -347,8 +355,8 @@ Public Class frmMain
                     End If
                 Else
                     If dr.Attached Then
-                        clsMain.PSTDetach(dr.PSTPath, True, "")
-                        dr.Attached = False
+                        strResult = clsMain.PSTDetach(dr.PSTPath, True, "")
+                        If strResult = "" Then dr.Attached = False
                     End If
                 End If
             Next
@@ -608,7 +616,7 @@ Public Class frmMain
                 cmnuGrid.Items(0).Enabled = False
                 cmnuGrid.Items(1).Enabled = False
         End Select
-        If dgvPSTFiles.SelectedRows.Count > 0 Then
+        If dgvPSTFiles.SelectedRows.Count = 1 Then
             dr = dgvPSTFiles.SelectedRows(0).DataBoundItem.Row
             cmnuGrid.Items(1).Enabled = dr.Attached
         End If

@@ -97,9 +97,13 @@ Public Class frmUpdate
 
         ' Read file
         If sr Is Nothing Then
+            LogAppend(strAnswer)
             strAnswer = "ERR: Reading manifest from " & strURLManifest
         Else
-            strManifest = sr.ReadToEnd
+            Try : strManifest = sr.ReadToEnd
+            Catch ex As Exception
+                strAnswer = "ERR:" & ex.ToString
+            End Try
             sr.Dispose()
         End If
 

@@ -21,12 +21,14 @@ Public Class ClsMainTests
 
     <Fact>
     Public Sub AFailedAttachReturnsTheErrorAndLeavesNoService()
-        Dim strText As String = Path.Combine(Work, "notes.pst")
+        Dim strText As String = Path.Combine(Work, "notes.pst"), strB As String = Pst("b")
         File.WriteAllText(strText, "plain text")
+        clsMain.PSTAttach(strB)
         Dim strErr As String = clsMain.PSTAttach(strText)
         Assert.Contains("'" & strText & "' is not a PST file", strErr)
         Assert.Contains("missing.pst", clsMain.PSTAttach(Path.Combine(Work, "missing.pst")))
-        Assert.Equal({"0"}, clsMain.PSTListing())
+        ' The archive that has the new service's default name stays.
+        Assert.Equal({"1", "Outlook Data File|" & strB}, clsMain.PSTListing())
     End Sub
 
     <Fact>

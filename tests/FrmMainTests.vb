@@ -186,6 +186,10 @@ Public Class FrmMainTests
         Assert.Contains("Profiles have changed", Assert.Single(lstSeen))
         frm.btnRefresh.PerformClick()
         Assert.Equal({"Outlook", "Work", "Home"}, frm.cboProfiles.Items.Cast(Of String))
+        ' A change of profile while a refresh checks the files.
+        frm.BeginInvoke(New Action(Sub() frm.cboProfiles.SelectedItem = "Work"))
+        frm.btnRefresh.PerformClick()
+        Assert.Equal({"Work mail"}, Names(frm))
     End Sub
 
     <Fact>
