@@ -69,7 +69,6 @@ Public Class clsMain
     ''' </summary>
     Public Shared Function PSTAttach(strPSTPath As String, Optional strProfile As String = "") As String
         Dim strResult As String = "Profile not found"
-        Dim strDisplayName As String
         Dim ivService As Integer
         Dim ivProfile As Integer
         Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
@@ -112,9 +111,6 @@ Public Class clsMain
                     ' The service is always added as "MSUPST MS", though lookups accept both
                     ' archive service names.
                     objService = objServices.Add("MSUPST MS")
-                    strDisplayName = objService.DisplayName
-                    ' The name that Add gave the new service, read before Configure.
-                    strDisplayName = objService.ProfSect(&H3001001E)
                     objPropBag = SmartPST.ProfManLoader.ProfManLoader.new_PropertyBag
                     objPropBag.Add(&H6700001E, strPSTPath)
                     Try
