@@ -20,7 +20,7 @@ Public Class clsMain
         Dim varData() As String = New String(0) {}
         Dim ivService As Integer
         Dim ivProfile As Integer
-        Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
+        Dim objProfiles As New ProfMan.Profiles
         Dim objProfile As ProfMan.Profile
         Dim objService As ProfMan.Service
         Dim objServices As ProfMan.Services
@@ -71,7 +71,7 @@ Public Class clsMain
         Dim strResult As String = "Profile not found"
         Dim ivService As Integer
         Dim ivProfile As Integer
-        Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
+        Dim objProfiles As New ProfMan.Profiles
         Dim objProfile As ProfMan.Profile
         Dim objService As ProfMan.Service
         Dim objServices As ProfMan.Services
@@ -111,7 +111,7 @@ Public Class clsMain
                     ' The service is always added as "MSUPST MS", though lookups accept both
                     ' archive service names.
                     objService = objServices.Add("MSUPST MS")
-                    objPropBag = SmartPST.ProfManLoader.ProfManLoader.new_PropertyBag
+                    objPropBag = New ProfMan.PropertyBag
                     objPropBag.Add(&H6700001E, strPSTPath)
                     Try
                         objService.Configure(, , objPropBag)
@@ -143,7 +143,7 @@ Public Class clsMain
         Dim strResult As String = "Profile not found"
         Dim ivService As Integer
         Dim ivProfile As Integer
-        Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
+        Dim objProfiles As New ProfMan.Profiles
         Dim objProfile As ProfMan.Profile
         Dim objService As ProfMan.Service
         Dim objServices As ProfMan.Services
@@ -203,7 +203,7 @@ Public Class clsMain
         Dim strResult As String = "Profile not found"
         Dim ivService As Integer
         Dim ivProfile As Integer
-        Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
+        Dim objProfiles As New ProfMan.Profiles
         Dim objProfile As ProfMan.Profile
         Dim objService As ProfMan.Service
         Dim objServices As ProfMan.Services
@@ -237,7 +237,7 @@ Public Class clsMain
 
                         If String.Compare(strPSTPath, strPSTDisplayName, True) = 0 Then
                             bFound = True
-                            Dim pbObjProps As ProfMan.PropertyBag = SmartPST.ProfManLoader.ProfManLoader.new_PropertyBag
+                            Dim pbObjProps As New ProfMan.PropertyBag
                             pbObjProps.Add(&H3001001E, strPSTNewname)
                             Try
                                 ' A failed Configure returns the exception text, as in PSTAttach.
@@ -269,7 +269,7 @@ Public Class clsMain
         Dim strResult As String = "Profile not found"
         Dim ivService As Integer
         Dim ivProfile As Integer
-        Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
+        Dim objProfiles As New ProfMan.Profiles
         Dim objProfile As ProfMan.Profile
         Dim objService As ProfMan.Service
         Dim objServices As ProfMan.Services
@@ -316,7 +316,7 @@ Public Class clsMain
     Public Shared Function ProfileList(Optional ByRef strProfileDefault As String = "") As String()
         ' Index 0 is left empty; profile names start at index 1.
         Dim varData() As String = New String(0) {}
-        Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
+        Dim objProfiles As New ProfMan.Profiles
         Dim objProfile As ProfMan.Profile
         Dim ivProfile As Integer
 
@@ -334,7 +334,7 @@ Public Class clsMain
     End Function
 
     Public Shared Function ProfileSetDefault(ByRef strProfileDefault As String) As Object
-        Dim objProfiles As ProfMan.Profiles = SmartPST.ProfManLoader.ProfManLoader.new_Profiles
+        Dim objProfiles As New ProfMan.Profiles
         Dim bFound As Boolean = False
         Dim ivProfile As Integer
 

@@ -1,4 +1,4 @@
-''' <summary>clsMain's profile functions, through ProfManLoader and the ProfMan stand-in.</summary>
+''' <summary>clsMain's profile functions, through the ProfMan stand-in.</summary>
 Public Class ClsMainTests
     Inherits UiTest
 
