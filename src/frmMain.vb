@@ -77,9 +77,7 @@ Public Class frmMain
         ' arrive here instead of on the command line.
         If System.Deployment.Application.ApplicationDeployment.IsNetworkDeployed Then
             If AppDomain.CurrentDomain.SetupInformation.ActivationArguments.ActivationData IsNot Nothing Then
-                intLoops = 0
                 For Each s As String In AppDomain.CurrentDomain.SetupInformation.ActivationArguments.ActivationData
-                    intLoops = intLoops + 1
                     clsMain.PSTAttach(s, "")
                 Next
             End If
@@ -188,7 +186,6 @@ Public Class frmMain
             Dim strMultiple As String = ""
             If dgvPSTFiles.SelectedRows.Count > 1 Then strMultiple = "s"
             If clsUtils.AskYesNo("This will detach and forget about (but not delete) the " & dgvPSTFiles.SelectedRows.Count & " highlighted PST" & strMultiple & "." & Environment.NewLine & "Is that OK?", "Please confirm") Then
-                drPST = dgvPSTFiles.SelectedRows(0).DataBoundItem.Row
                 strResult = ""
                 For Each dr As DataGridViewRow In dgvPSTFiles.SelectedRows
                     drPST = dr.DataBoundItem.Row
@@ -275,7 +272,6 @@ Public Class frmMain
         ' contain a "|".
         For intLoops = 1 To CInt(strPSTList(0))
             strLine = strPSTList(intLoops)
-            Dim tmp As String = intLoops & " " & strLine
             strPST = strLine.Split("|")
             strDisplayName = strPST(0)
             strPSTPath = strPST(1)
@@ -425,22 +421,12 @@ Public Class frmMain
                 Dim strResult As String = ""
                 If dr.Attached Then
                     strResult = clsMain.PSTDetach(strPSTPath, True, "")
-                    If strResult <> "" Then
-                        If strResult <> "Already in profile" Then
-                        End If
-                    Else
-                        dr.Attached = False
-                    End If
+                    If strResult = "" Then dr.Attached = False
                     dr.Status = strResult
 
                 Else
                     strResult = clsMain.PSTAttach(strPSTPath, "")
-                    If strResult <> "" Then
-                        If strResult <> "Already in profile" Then
-                        End If
-                    Else
-                        dr.Attached = True
-                    End If
+                    If strResult = "" Then dr.Attached = True
                     dr.Status = strResult
                 End If
 
@@ -746,7 +732,7 @@ Public Class frmMain
 
     Private Sub lnklblProfiles_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnklblProfiles.LinkClicked
         ' Opens the Mail control panel applet from Outlook's folder.
-        System.Diagnostics.Process.Start("" & clsFileUtils.PathPart(gApp.strOutlookExePath, clsFileUtils.PathParts.Folder) & "\mlcfg32.cpl")
+        System.Diagnostics.Process.Start(clsFileUtils.PathPart(gApp.strOutlookExePath, clsFileUtils.PathParts.Folder) & "\mlcfg32.cpl")
     End Sub
     ''' <summary>
     ''' Builds a comma-joined list of names, skipping entry 0, such as "Outlook,Work". It returns
