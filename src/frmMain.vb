@@ -602,10 +602,6 @@ Public Class frmMain
                 cmnuGrid.Items(0).Enabled = False
                 cmnuGrid.Items(1).Enabled = False
         End Select
-        If dgvPSTFiles.SelectedRows.Count = 1 Then
-            dr = dgvPSTFiles.SelectedRows(0).DataBoundItem.Row
-            cmnuGrid.Items(1).Enabled = dr.Attached
-        End If
     End Sub
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
         RemoveSelected()
