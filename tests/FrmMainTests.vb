@@ -29,6 +29,8 @@ Public Class FrmMainTests
         Dim frm As frmMain = OpenMain()
         Answer("Open", Sub(dlg) AllControls(dlg).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = """" & strA & """ """ & strB & """ """ & strText & """")
         Dim lstErrors As List(Of String) = Answer("OK")
+        ' Mono's file dialog opens in the folder an earlier run left in the user's home; give it one that exists.
+        GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("SetValue").Invoke(Nothing, {"FileDialog", "LastFolder", Work})
         frm.btnAdd.PerformClick()
         Assert.Equal({"Alpha", "Beta"}, Names(frm).OrderBy(Function(s) s))
         Assert.Contains("Err '" & strText & "'", Assert.Single(lstErrors))
